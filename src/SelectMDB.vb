@@ -4,8 +4,8 @@ Public Class SelectMDB
         FolderBrowserDialog1.SelectedPath = lblSelectedDirectory.Text
         If FolderBrowserDialog1.ShowDialog > 0 Then
             lblSelectedDirectory.Text = FolderBrowserDialog1.SelectedPath
-            Properties.Settings.Default.ResultFile = FolderBrowserDialog1.SelectedPath
-            Properties.Settings.Default.Save()
+            My.Settings.ResultFile = FolderBrowserDialog1.SelectedPath
+            My.Settings.Save()
         End If
         ChangeData()
     End Sub
@@ -62,7 +62,7 @@ Public Class SelectMDB
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' The hidden File column holds the full path added by ChangeData.
-            Properties.Settings.Default.ResultDataFileName = DataGridView1.CurrentRow.Cells("File").Value.ToString
+            My.Settings.ResultDataFileName = DataGridView1.CurrentRow.Cells("File").Value.ToString
             Dim mfrm As MainForm1 = New MainForm1
             mfrm.Show()
         Catch ex As Exception
@@ -84,8 +84,8 @@ Public Class SelectMDB
         DataGridView1.Columns("大会名").Width = 330
         DataGridView1.Columns("Data").Width = 200
         DataGridView1.Columns("File").Visible = False
-        lblSelectedDirectory.Text = Properties.Settings.Default.ResultFile.ToString
-        Properties.Settings.Default.Save()
+        lblSelectedDirectory.Text = My.Settings.ResultFile.ToString
+        My.Settings.Save()
         ChangeData()
     End Sub
 End Class
