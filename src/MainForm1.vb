@@ -746,15 +746,18 @@ Public Class MainForm1
 
             ' flag1, flag2 and rownum are fields, and each call resets the flags. After a
             ' recursive skip they describe the innermost call. If the last row is empty or
-            ' withdrawn, it is not selected.
+            ' withdrawn, it is not selected. The earlier row is cleared first: with MultiSelect off the
+            ' grid holds one row on Windows, but Mono's grid keeps both selected.
             If rownum = maxcnt - 1 Then
                 ' 展開盤用のデータが更新されない対策　最後のデータでrownumがカウントアップされず同じ行の表示が繰り返されてしまう
                 If flag1 = False Then
                     If flag2 = False Then
+                        DGV.ClearSelection()
                         DGV.Rows(rownum).Selected = True
                     End If
                 End If
             Else
+                DGV.ClearSelection()
                 DGV.Rows(rownum).Selected = True
             End If
         End If
