@@ -43,6 +43,7 @@ Public Class ConsoleTests
         Start()
         Assert.That(Meet.Find(Of Label)(console, "lblCompName1").Text, [Is].EqualTo("サンプル水泳競技大会"))
         Assert.That(Meet.Find(Of Label)(console, "lblPlace").Text, [Is].EqualTo("サンプル市民プール"))
+        Assert.That(Meet.Find(Of Label)(console, "lblDate").Text, [Is].EqualTo(#7/18/2026#.ToString("D") & "～" & #7/19/2026#.ToString("M")))
         Dim items = Meet.Find(Of ListBox)(console, "lstPro").Items.Cast(Of MainForm1.ProLst).Select(Function(p) p.DisplayString).ToArray()
         Assert.That(items, [Is].EqualTo({"No.1 一般男子50m自由形 予選  1組", "No.1 一般男子50m自由形 予選  2組", "No.2 高校女子100m平泳ぎ タイム決勝", "No.3 一般混合4×50mフリーリレー タイム決勝", "No.4 一般男子50m自由形 決勝"}))
         Assert.That(Column(Grid(), 1), [Is].EqualTo({"青木　一郎", "井上　二郎", "", "上田　三郎", "江藤　四郎", "小川　五郎", "加藤　六郎", "木村　七郎"}))
@@ -137,6 +138,7 @@ Public Class ConsoleTests
     <Test>
     Public Sub EventResultRanksEveryHeatTogether()
         Start()
+        Meet.Find(Of NumericUpDown)(console, "numericUpDown1").Value = 4
         Press("button1")
         Assert.That(Column(Board(), 0).Take(4), [Is].EqualTo({"1", "2", "3", "4"}))
         Assert.That(Column(Board(), 3).Take(2), [Is].EqualTo({"佐藤　十郎", "上田　三郎"}))

@@ -26,7 +26,6 @@ Module Meet
 
     Public Function StartScreen(ByVal folder As String) As YouTubeLiveTiming.SelectMDB
         YouTubeLiveTiming.My.Settings.ResultFile = folder
-        YouTubeLiveTiming.My.Settings.SleepTime = 4
         Dim f As New YouTubeLiveTiming.SelectMDB
         f.Show()
         Application.DoEvents()
