@@ -41,7 +41,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Public Class OleDbCommand
-        Public Property Connection As OleDbConnection
+        Friend Property Connection As OleDbConnection
         Public Property CommandText As String
         Public ReadOnly Property Parameters As New OleDbParameterCollection()
 
