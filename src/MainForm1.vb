@@ -1052,6 +1052,10 @@ Public Class MainForm1
         If e.RowIndex = -1 Then
             Return
         End If
+        ' Mono's grid raises CellClick on mouse-down, before the click moves the selection, so the
+        ' clicked row is selected here before SelectedCells is read.
+        DGV.ClearSelection()
+        DGV.Rows(e.RowIndex).Selected = True
 
         ' Rowの表示順に表示された場合、次の番号を辿る必要がある
         If e.RowIndex = 0 Then

@@ -104,9 +104,14 @@ Public Class ConsoleTests
     Public Sub ClickingARowIntroducesThatSwimmer()
         Start()
         Dim g = Grid()
-        g.CurrentCell = g.Rows(6).Cells(0)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(0, 6)})
+        Dim click = Sub(row As Integer)
+                        Dim r = g.GetCellDisplayRectangle(1, row, False)
+                        GetType(DataGridView).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)})
+                    End Sub
+        click(6)
         Assert.That({Intro(1), Intro(3)}, [Is].EqualTo({"加藤　六郎", "7"}))
+        click(1)
+        Assert.That({Intro(1), Intro(3)}, [Is].EqualTo({"井上　二郎", "2"}))
     End Sub
 
     <Test>
