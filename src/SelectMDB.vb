@@ -53,6 +53,8 @@ Public Class SelectMDB
                 cn.Close()
             Next
         Catch
+        Finally
+            cn.Close()
         End Try
         ' Numbers are two-digit strings, so text order matches numeric order.
         DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
@@ -65,9 +67,9 @@ Public Class SelectMDB
             My.Settings.ResultDataFileName = DataGridView1.CurrentRow.Cells("File").Value.ToString
             Dim mfrm As MainForm1 = New MainForm1
             mfrm.Show()
+            Me.Visible = False
         Catch ex As Exception
         End Try
-        Me.Visible = False
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

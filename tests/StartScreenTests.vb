@@ -18,6 +18,9 @@ Public Class StartScreenTests
 
     <Test>
     Public Sub ChoosingAMeetOpensTheConsole()
+        Dim none = Meet.StartScreen(IO.Directory.CreateDirectory(IO.Path.Combine(folder, "empty")).FullName)
+        Meet.Find(Of Button)(none, "btnClose").PerformClick()
+        Assert.That(none.Visible, [Is].True)
         Dim f = Meet.StartScreen(folder)
         Meet.Find(Of Button)(f, "btnClose").PerformClick()
         Assert.That(YouTubeLiveTiming.My.Settings.ResultDataFileName, [Is].EqualTo(IO.Path.Combine(folder, "Swim01.mdb")))
