@@ -291,6 +291,16 @@ Public Class MainForm4
     End Sub
 
     ''' <summary>
+    ''' A time such as "1:02.10" or "59.80" in seconds (62.1, 59.8), so that times sort by value
+    ''' whichever format they have. A blank time gives DBNull.
+    ''' </summary>
+    Private Function GoalSeconds(ByVal goal As Object) As Object
+        Dim parts() As String = goal.ToString().Trim().Split(":"c)
+        If parts(0) = "" Then Return DBNull.Value
+        Return Val(parts(parts.Length - 1)) + If(parts.Length > 1, Val(parts(0)) * 60, 0)
+    End Function
+
+    ''' <summary>
     ''' One heat of an individual event. Cell indexes in this method depend on this column order: 0
     ''' rank, 1 lane, 2 name, 3 affiliation, 4 time, 5 remarks.
     ''' </summary>
@@ -344,6 +354,7 @@ Public Class MainForm4
         Dt.Columns.Add("カナ")
         Dt.Columns.Add("所属名称１")
         Dt.Columns.Add("ゴール")
+        Dt.Columns.Add("ゴール秒", GetType(Double))
         Dt.Columns.Add("新記録印刷マーク")
         Dt.Columns.Add("棄権印刷マーク")
         Dt.Columns.Add("中間新記録マーク")
@@ -402,6 +413,7 @@ Public Class MainForm4
 
 
             dtRow("ゴール") = dr2("ゴール")
+            dtRow("ゴール秒") = GoalSeconds(dr2("ゴール"))
             dtRow("新記録印刷マーク") = dr2("新記録印刷マーク").ToString().Trim()
             dtRow("棄権印刷マーク") = dr2("棄権印刷マーク").ToString().Trim()
             dtRow("中間新記録マーク") = dr2("中間新記録マーク").ToString().Trim()
@@ -467,10 +479,9 @@ Public Class MainForm4
                 dataGridView.Rows.Add(R1)
             Next
         Else
-            ' Order is 有効 descending, then ゴール, then the withdrawal mark. Every DataTable column
-            ' here is a String, so ゴール sorts as text. Ranks follow time order only while all times
-            ' share one format, since "1:02.10" sorts before "59.80" as text.
-            dv.Sort = "有効 desc,ゴール,棄権印刷マーク"
+            ' Order is 有効 descending, then the time in seconds (ゴール秒), then the withdrawal mark,
+            ' so "59.80" comes before "1:02.10".
+            dv.Sort = "有効 desc,ゴール秒,棄権印刷マーク"
             ' Tie-aware ranking over rows already sorted by time. rec is the rank shown and rec2
             ' counts rows that share the current time. Times 30.00, 30.00, 31.00 give ranks 1, 1,
             ' 3, because the third row adds the two tied rows to rec.
@@ -582,6 +593,7 @@ Public Class MainForm4
         Dt.Columns.Add("第３カナ")
         Dt.Columns.Add("第４カナ")
         Dt.Columns.Add("ゴール")
+        Dt.Columns.Add("ゴール秒", GetType(Double))
         Dt.Columns.Add("中間記録")
         Dt.Columns.Add("新記録印刷マーク")
         Dt.Columns.Add("棄権印刷マーク")
@@ -637,6 +649,7 @@ Public Class MainForm4
             dtRow("第３カナ") = dr2("第３カナ").ToString().Trim()
             dtRow("第４カナ") = dr2("第４カナ").ToString().Trim()
             dtRow("ゴール") = dr2("ゴール")
+            dtRow("ゴール秒") = GoalSeconds(dr2("ゴール"))
             dtRow("中間記録") = dr2("中間記録")
             dtRow("新記録印刷マーク") = dr2("新記録印刷マーク").ToString().Trim()
             dtRow("棄権印刷マーク") = dr2("棄権印刷マーク").ToString().Trim()
@@ -698,7 +711,7 @@ Public Class MainForm4
                 dataGridView.Rows.Add(R1)
             Next
         Else
-            dv.Sort = "有効 desc ,ゴール,棄権印刷マーク"
+            dv.Sort = "有効 desc ,ゴール秒,棄権印刷マーク"
             Dim rec As Integer = 1
             Dim rec1 As String = ""
             Dim rec2 As Integer = 0
@@ -804,6 +817,7 @@ Public Class MainForm4
         Dt.Columns.Add("カナ")
         Dt.Columns.Add("所属名称１")
         Dt.Columns.Add("ゴール")
+        Dt.Columns.Add("ゴール秒", GetType(Double))
         Dt.Columns.Add("新記録印刷マーク")
         Dt.Columns.Add("棄権印刷マーク")
         Dt.Columns.Add("中間新記録マーク")
@@ -850,6 +864,7 @@ Public Class MainForm4
             End If
 
             dtRow("ゴール") = dr2("ゴール")
+            dtRow("ゴール秒") = GoalSeconds(dr2("ゴール"))
             dtRow("新記録印刷マーク") = dr2("新記録印刷マーク").ToString().Trim()
             dtRow("棄権印刷マーク") = dr2("棄権印刷マーク").ToString().Trim()
             dtRow("中間新記録マーク") = dr2("中間新記録マーク").ToString().Trim()
@@ -873,40 +888,44 @@ Public Class MainForm4
             laneCount = intLaneFinal
         End If
         If Not _blnresult Then
-            For i As Integer = 1 To laneCount
-                Dim R1 As DataGridViewRow = New DataGridViewRow()
-                R1.CreateCells(dataGridView)
-                If Not ChkZero Then
-                    dv.RowFilter = "水路 = " & i
-                Else
-                    dv.RowFilter = "水路 = " & i - 1
-                End If
-
-                If dv.Count = 1 Then
-                    For Each r As DataRowView In dv
-                        With R1
-                            .Cells(2).Value = r("水路").ToString().Trim()
-                            .Cells(3).Value = r("氏名").ToString().Trim()
-                            .Cells(4).Value = r("所属名称１").ToString().Trim()
-                            .Cells(6).Value = r("棄権印刷マーク").ToString().Trim
-                            .Height = RowHeight
-                        End With
-                    Next
-                Else
+            ' One block of lanes for each heat, in heat order, with the heat in column 1.
+            For Each kumi As DataRow In Dt.DefaultView.ToTable(True, "組").Rows
+                For i As Integer = 1 To laneCount
+                    Dim R1 As DataGridViewRow = New DataGridViewRow()
+                    R1.CreateCells(dataGridView)
+                    R1.Cells(1).Value = kumi("組")
                     If Not ChkZero Then
-                        R1.Cells(2).Value = i.ToString()
+                        dv.RowFilter = "組 = " & kumi("組") & " And 水路 = " & i
                     Else
-                        R1.Cells(2).Value = i.ToString() - 1
+                        dv.RowFilter = "組 = " & kumi("組") & " And 水路 = " & i - 1
                     End If
 
-                End If
+                    If dv.Count = 1 Then
+                        For Each r As DataRowView In dv
+                            With R1
+                                .Cells(2).Value = r("水路").ToString().Trim()
+                                .Cells(3).Value = r("氏名").ToString().Trim()
+                                .Cells(4).Value = r("所属名称１").ToString().Trim()
+                                .Cells(6).Value = r("棄権印刷マーク").ToString().Trim
+                                .Height = RowHeight
+                            End With
+                        Next
+                    Else
+                        If Not ChkZero Then
+                            R1.Cells(2).Value = i.ToString()
+                        Else
+                            R1.Cells(2).Value = i.ToString() - 1
+                        End If
 
-                R1.Height = RowHeight
-                dataGridView.Rows.Add(R1)
+                    End If
+
+                    R1.Height = RowHeight
+                    dataGridView.Rows.Add(R1)
+                Next
             Next
         Else
             ' Ranks here run across all heats of the event, not heat by heat.
-            dv.Sort = "有効 desc,ゴール,棄権印刷マーク"
+            dv.Sort = "有効 desc,ゴール秒,棄権印刷マーク"
             Dim rec As Integer = 1
             Dim rec1 As String = ""
             Dim rec2 As Integer = 0
@@ -1013,6 +1032,7 @@ Public Class MainForm4
         Dt.Columns.Add("第３カナ")
         Dt.Columns.Add("第４カナ")
         Dt.Columns.Add("ゴール")
+        Dt.Columns.Add("ゴール秒", GetType(Double))
         Dt.Columns.Add("中間記録")
         Dt.Columns.Add("新記録印刷マーク")
         Dt.Columns.Add("棄権印刷マーク")
@@ -1063,6 +1083,7 @@ Public Class MainForm4
             dtRow("第３カナ") = dr2("第３カナ").ToString().Trim()
             dtRow("第４カナ") = dr2("第４カナ").ToString().Trim()
             dtRow("ゴール") = dr2("ゴール")
+            dtRow("ゴール秒") = GoalSeconds(dr2("ゴール"))
             dtRow("中間記録") = dr2("中間記録")
             dtRow("新記録印刷マーク") = dr2("新記録印刷マーク").ToString().Trim()
             dtRow("棄権印刷マーク") = dr2("棄権印刷マーク").ToString().Trim()
@@ -1086,42 +1107,46 @@ Public Class MainForm4
             laneCount = intLaneFinal
         End If
         If Not blnResult Then
-            For i As Integer = 1 To laneCount
-                Dim R1 As DataGridViewRow = New DataGridViewRow()
-                R1.CreateCells(dataGridView)
-                If Not ChkZero Then
-                    dv.RowFilter = "水路 = " & i
-                Else
-                    dv.RowFilter = "水路 = " & i - 1
-                End If
-                If dv.Count = 1 Then
-                    For Each r As DataRowView In dv
-                        With R1
-                            .Cells(2).Value = r("水路").ToString().Trim()
-                            .Cells(3).Value = r("チーム名").ToString().Trim()
-                            .Cells(4).Value = r("第１泳者").ToString().Trim()
-                            .Cells(5).Value = r("第２泳者").ToString().Trim()
-                            .Cells(6).Value = r("第３泳者").ToString().Trim()
-                            .Cells(7).Value = r("第４泳者").ToString().Trim()
-                            .Cells(9).Value = r("棄権印刷マーク").ToString().Trim
-
-
-                            .Height = RowHeight
-                        End With
-                    Next
-                Else
+            ' One block of lanes for each heat, in heat order, with the heat in column 1.
+            For Each kumi As DataRow In Dt.DefaultView.ToTable(True, "組").Rows
+                For i As Integer = 1 To laneCount
+                    Dim R1 As DataGridViewRow = New DataGridViewRow()
+                    R1.CreateCells(dataGridView)
+                    R1.Cells(1).Value = kumi("組")
                     If Not ChkZero Then
-                        R1.Cells(2).Value = i.ToString()
+                        dv.RowFilter = "組 = " & kumi("組") & " And 水路 = " & i
                     Else
-                        R1.Cells(2).Value = i.ToString() - 1
+                        dv.RowFilter = "組 = " & kumi("組") & " And 水路 = " & i - 1
                     End If
-                End If
+                    If dv.Count = 1 Then
+                        For Each r As DataRowView In dv
+                            With R1
+                                .Cells(2).Value = r("水路").ToString().Trim()
+                                .Cells(3).Value = r("チーム名").ToString().Trim()
+                                .Cells(4).Value = r("第１泳者").ToString().Trim()
+                                .Cells(5).Value = r("第２泳者").ToString().Trim()
+                                .Cells(6).Value = r("第３泳者").ToString().Trim()
+                                .Cells(7).Value = r("第４泳者").ToString().Trim()
+                                .Cells(9).Value = r("棄権印刷マーク").ToString().Trim
 
-                R1.Height = RowHeight
-                dataGridView.Rows.Add(R1)
+
+                                .Height = RowHeight
+                            End With
+                        Next
+                    Else
+                        If Not ChkZero Then
+                            R1.Cells(2).Value = i.ToString()
+                        Else
+                            R1.Cells(2).Value = i.ToString() - 1
+                        End If
+                    End If
+
+                    R1.Height = RowHeight
+                    dataGridView.Rows.Add(R1)
+                Next
             Next
         Else
-            dv.Sort = "有効 desc ,ゴール,棄権印刷マーク"
+            dv.Sort = "有効 desc ,ゴール秒,棄権印刷マーク"
             Dim rec As Integer = 1
             Dim rec1 As String = ""
             Dim rec2 As Integer = 0

@@ -138,10 +138,15 @@ Public Class ConsoleTests
         Choose(3)
         Press("btnResult")
         Assert.That(Column(Board(), 7), [Is].EqualTo({"1:50.10(27.40)", "1:52.40(27.90)", "1:53.20(28.10)"}))
+        Meet.Change(IO.Path.Combine(folder, "Swim01.mdb"), "UPDATE 記録マスター SET ゴール = ? WHERE UID = 1 AND 水路 = 8", "1:00.20")
+        Choose(0)
+        Press("btnResult")
+        Assert.That(Column(Board(), 4).Skip(5), [Is].EqualTo({"1:00.20", ""}))
     End Sub
 
     <Test>
     Public Sub EventResultRanksEveryHeatTogether()
+        Meet.Change(IO.Path.Combine(folder, "Swim01.mdb"), "UPDATE 記録マスター SET ゴール = ? WHERE UID = 1 AND 水路 = 8", "1:00.20")
         Start()
         Meet.Find(Of NumericUpDown)(console, "numericUpDown1").Value = 4
         Press("button1")
