@@ -96,14 +96,13 @@ Public Class MainForm1
         End If
         lblDate.Text = compdays
 
-        ' If reading ゼロコース使用 throws, the zero course stays off. The name and venue labels then
-        ' keep their designer text, since their assignments come after it in the same Try.
+        lblCompName1.Text = OleDbrd("大会名１").ToString.Trim
+        lblPlace.Text = OleDbrd("開催地").ToString.Trim
+        ' If reading ゼロコース使用 throws, the zero course stays off.
         Try
             If OleDbrd("ゼロコース使用") = 1 Then
                 blnLaneZero = True
             End If
-            lblCompName1.Text = OleDbrd("大会名１").ToString.Trim
-            lblPlace.Text = OleDbrd("開催地").ToString.Trim
         Catch
             blnLaneZero = False
         End Try
@@ -694,21 +693,21 @@ Public Class MainForm1
 
     ''' <summary>
     ''' This selects the grid row whose lane equals LaneOrder(s). An empty or 棄権 lane advances index
-    ''' and recurses to the next position, so one press can skip several lanes. Only the first
-    ''' intLaneFinal rows are searched. A grid with fewer rows throws, and the empty Catch swallows
-    ''' it.
+    ''' and recurses to the next position, so one press can skip several lanes. Only the round's
+    ''' lanes (NoOfLane) are searched. A lane that the grid lacks leaves rownum at 999.
     ''' </summary>
     Private Sub sensyuOrder(s As Integer)
         ' 次選手表示ボタンが押されたとき
         ' レーンの最大(組内の有効な泳者数)回分、連続して実行
         ' index の選手の処理を行う
 
-        Dim maxcnt As Integer = intLaneFinal          ' 決勝レースの場合 一巡のケース + 棄権者を考慮してもう一巡する
+        Dim maxcnt As Integer = NoOfLane(CType(lstPro.SelectedItem, ProLst).Stlst)          ' 決勝レースの場合 一巡のケース + 棄権者を考慮してもう一巡する
         Dim s2 As Integer = s
         Dim K As Integer = 0
 
         flag1 = False
         flag2 = False
+        rownum = 999
 
         If index <= (maxcnt - 1) Then
             Try
@@ -744,7 +743,7 @@ Public Class MainForm1
             Catch
             End Try
 
-            ' flag1, flag2 and rownum are fields, and each call resets the flags. After a
+            ' flag1, flag2 and rownum are fields, and each call resets them. After a
             ' recursive skip they describe the innermost call. If the last row is empty or
             ' withdrawn, it is not selected. The earlier row is cleared first: with MultiSelect off the
             ' grid holds one row on Windows, but Mono's grid keeps both selected.
@@ -805,7 +804,7 @@ Public Class MainForm1
             sensyuOrder(index)       'その時の index の選手を表示
             index += 1               'もう一度ボタンが押されたときに 次の選手が表示されるように＋１
 
-            If IsNothing(DGV.Rows(rownum).Cells(3).Value) = False Then
+            If rownum <> 999 AndAlso IsNothing(DGV.Rows(rownum).Cells(3).Value) = False Then
                 ' Overlay text is read by cell position. The individual layout is lane, name,
                 ' affiliation, 備考, time. The relay layout is lane, team, four legs, 備考, time.
                 ' Changing the column order in Kojin or Relay shifts these.
@@ -841,14 +840,15 @@ Public Class MainForm1
     End Sub
 
     ''' <summary>
-    ''' LaneOrder is filled from intLaneFinal only. Centre mode alternates from the outside inward
-    ''' and ends at the middle lane, e.g. for 8 lanes 8, 1, 7, 2, 6, 3, 5, 4. Odd counts start from
-    ''' lane 1. Lane counts outside 6 to 10 leave LaneOrder unchanged.
+    ''' LaneOrder is filled for the selected round's lane count (NoOfLane). Centre mode alternates
+    ''' from the outside inward and ends at the middle lane, e.g. for 8 lanes 8, 1, 7, 2, 6, 3, 5, 4.
+    ''' Odd counts start from lane 1. Lane counts outside 6 to 10 leave LaneOrder unchanged.
     ''' </summary>
     Private Sub SetLaneOrder()   '6～10を想定
+        Dim lanes As Integer = NoOfLane(CType(lstPro.SelectedItem, ProLst).Stlst)
         If rdC.Checked = True Then
 
-            Select Case intLaneFinal
+            Select Case lanes
                 Case 6
                     LaneOrder(0) = 6
                     LaneOrder(1) = 1
@@ -911,9 +911,9 @@ Public Class MainForm1
                     End If
             End Select
         Else        '順位盤展開のため
-            Select Case intLaneFinal
+            Select Case lanes
                 ' Counts 6 to 9 all fill lanes 1 to 9. Positions past the lane count are never
-                ' reached, because sensyuOrder stops at intLaneFinal.
+                ' reached, because sensyuOrder stops at the round's lane count.
                 Case 6, 7, 8, 9
                     LaneOrder(0) = 1
                     LaneOrder(1) = 2
@@ -1061,8 +1061,8 @@ Public Class MainForm1
         If e.RowIndex = 0 Then
             index = e.RowIndex
         Else
-            ' index is taken from the clicked row number and then advanced. btnN_Click continues
-            ' from that LaneOrder position.
+            ' index holds the clicked row until the overlay is set; it then becomes the clicked
+            ' lane's LaneOrder position and is advanced, so btnN_Click continues after that lane.
             index = e.RowIndex
         End If
 
@@ -1100,6 +1100,7 @@ Public Class MainForm1
             mf3.SendData3 = DGV.SelectedCells(0).Value.ToString
         End If
 
+        index = Array.IndexOf(LaneOrder, CInt(DGV.Rows(e.RowIndex).Cells("レーン").Value))
         index += 1
 
     End Sub

@@ -89,7 +89,21 @@ Public Class ConsoleTests
     End Sub
 
     <Test>
+    Public Sub NextSwimmerPassesOverALaneTheRoundDoesNotHave()
+        Meet.Change(IO.Path.Combine(folder, "Swim01.mdb"), "UPDATE 大会設定 SET 使用水路予選 = ?", 5)
+        Start()
+        Meet.Find(Of RadioButton)(console, "rdC").Checked = True
+        Choose(2)
+        Press("btnN")
+        Assert.That(Intro(3), [Is].EqualTo("6"))
+        Choose(0)
+        Press("btnN", 2)
+        Assert.That({Intro(1), Intro(3)}, [Is].EqualTo({"青木　一郎", "1"}))
+    End Sub
+
+    <Test>
     Public Sub CentreEntryComesFromTheOutsideLanesInward()
+        Meet.Change(IO.Path.Combine(folder, "Swim01.mdb"), "UPDATE 大会設定 SET 使用水路決勝 = ?", 10)
         Start()
         Meet.Find(Of RadioButton)(console, "rdC").Checked = True
         Dim lanes As New List(Of String)
@@ -103,6 +117,7 @@ Public Class ConsoleTests
     <Test>
     Public Sub ClickingARowIntroducesThatSwimmer()
         Start()
+        Meet.Find(Of RadioButton)(console, "rdC").Checked = True
         Dim g = Grid()
         Dim click = Sub(row As Integer)
                         Dim r = g.GetCellDisplayRectangle(1, row, False)
@@ -112,6 +127,8 @@ Public Class ConsoleTests
         Assert.That({Intro(1), Intro(3)}, [Is].EqualTo({"加藤　六郎", "7"}))
         click(1)
         Assert.That({Intro(1), Intro(3)}, [Is].EqualTo({"井上　二郎", "2"}))
+        Press("btnN")
+        Assert.That(Intro(3), [Is].EqualTo("6"))
     End Sub
 
     <Test>
