@@ -114,7 +114,7 @@ Public Class MainForm1
         Program() 'プログラムリストの生成
 
         ' These reads need a selected item; Program leaves index 0 selected.
-        mf4.SendData = lstPro.Text.ToString
+        mf4.SendData = lstPro.Text
         mf4.SendSexN = CType(lstPro.SelectedItem, ProLst).Stlst.SexN
 
         mf3.Show()
@@ -153,7 +153,6 @@ Public Class MainForm1
         Dim sex As String() = New String() {"", "男子", "女子", "混合"}
 
         Dim OleDbcon3 As New OleDb.OleDbConnection
-        Dim OleDbcom3 As New OleDb.OleDbCommand
 
         OleDbcon3.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MDBpath & ";Persist Security Info=False"
         OleDbcon3.Open()
@@ -276,7 +275,6 @@ Public Class MainForm1
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None   '行自動幅調整をなくし明示的に指定するようにする
 
             Dim OleDbcon4 As New OleDb.OleDbConnection
-            Dim OleDbcom4 As New OleDb.OleDbCommand
 
             Dim dt As New DataTable
             dt.Columns.Add("競技番号")
@@ -450,7 +448,6 @@ Public Class MainForm1
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None   '行自動幅調整をなくし明示的に指定するようにする
 
             Dim OleDbcon4 As New OleDb.OleDbConnection
-            Dim OleDbcom4 As New OleDb.OleDbCommand
             ' パラメーターで渡されたstProgramの情報+[lanes]の参加レーン数を埋める
             ' No., Class, Sex,, 種目, 距離, 予決, 組 + レーン数, (スタート)時間 
 
@@ -648,7 +645,7 @@ Public Class MainForm1
     ''' </summary>
     Private Sub hyouji()
         index = 0   ''選手順リセット
-        mf4.SendData = lstPro.Text.ToString
+        mf4.SendData = lstPro.Text
         mf4.SendSexN = CType(lstPro.SelectedItem, ProLst).Stlst.SexN
         mf3.SendData1 = ""
         mf3.SendData2 = ""
@@ -702,7 +699,6 @@ Public Class MainForm1
         ' index の選手の処理を行う
 
         Dim maxcnt As Integer = NoOfLane(CType(lstPro.SelectedItem, ProLst).Stlst)          ' 決勝レースの場合 一巡のケース + 棄権者を考慮してもう一巡する
-        Dim s2 As Integer = s
         Dim K As Integer = 0
 
         flag1 = False
@@ -712,7 +708,7 @@ Public Class MainForm1
         If index <= (maxcnt - 1) Then
             Try
                 While K < maxcnt
-                    If CInt(DGV.Rows(K).Cells("レーン").Value.ToString) = LaneOrder(s2) Then
+                    If CInt(DGV.Rows(K).Cells("レーン").Value.ToString) = LaneOrder(s) Then
                         rownum = K                  ' これから表示する選手の行数
                     End If
                     K += 1
@@ -1009,7 +1005,7 @@ Public Class MainForm1
     ''' </summary>
     Private Sub lstPro_SelectedIndexChanged(sender As Object, e As EventArgs)
         mf3.ShowPicturebox = False
-        mf4.SendData = lstPro.Text.ToString()
+        mf4.SendData = lstPro.Text
 
         button2.Text = "スタートリスト表示"
         mf4.blnShow = False
@@ -1107,7 +1103,7 @@ Public Class MainForm1
 
     Private Sub btnStartList_Click(sender As Object, e As EventArgs)
         mf3.ShowPicturebox = False
-        mf4.SendData = lstPro.Text.ToString
+        mf4.SendData = lstPro.Text
         mf4.Visible = True
         mf4.ChkKamei = chkKamei.Checked
         mf4.SendPnum = CType(lstPro.SelectedItem, ProLst).Stlst.Pnum
@@ -1213,7 +1209,7 @@ Public Class MainForm1
     ''' The spinner allows 1 to 4, so the Int16 conversion cannot overflow.
     ''' </summary>
     Private Sub numericUpDown1_ValueChanged(sender As Object, e As EventArgs)
-        My.Settings.SleepTime = Convert.ToInt16(numericUpDown1.Value.ToString)
+        My.Settings.SleepTime = Convert.ToInt16(numericUpDown1.Value)
         My.Settings.Save()
     End Sub
 

@@ -343,7 +343,6 @@ Public Class MainForm4
         dataGridView.Columns("備考").Width = 130
 
         Dim Cn As New OleDbConnection
-        Dim cmd As New OleDbCommand
         Dim Dt As New DataTable
 
         Dt.Columns.Add("競技番号")
@@ -576,7 +575,6 @@ Public Class MainForm4
         dataGridView.Columns.Add("備考", "備考")
 
         Dim Cn As New OleDbConnection
-        Dim cmd As New OleDbCommand
         Dim Dt As New DataTable
 
         Dt.Columns.Add("競技番号")
@@ -806,7 +804,6 @@ Public Class MainForm4
         dataGridView.Columns("備考").Width = 130
 
         Dim Cn As New OleDbConnection
-        Dim cmd As New OleDbCommand
         Dim Dt As New DataTable
 
         Dt.Columns.Add("競技番号")
@@ -1015,7 +1012,6 @@ Public Class MainForm4
         dataGridView.Columns.Add("備考", "備考")
 
         Dim Cn As New OleDbConnection
-        Dim cmd As New OleDbCommand
         Dim Dt As New DataTable
 
         Dt.Columns.Add("競技番号")

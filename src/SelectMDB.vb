@@ -12,7 +12,6 @@ Public Class SelectMDB
 
     Private Sub ChangeData()
         Dim cn As New System.Data.OleDb.OleDbConnection
-        Dim cm As New System.Data.OleDb.OleDbCommand
         Dim cm1 As System.Data.OleDb.OleDbCommand
         Dim rd As System.Data.OleDb.OleDbDataReader
         DataGridView1.Rows.Clear()
@@ -26,7 +25,7 @@ Public Class SelectMDB
             Dim tf() As String = System.IO.Directory.GetFiles(lblSelectedDirectory.Text, "Swim*.mdb", IO.SearchOption.TopDirectoryOnly)
             For i = 0 To tf.Length - 1
                 Dim strFile As String
-                strFile = tf(i).ToString
+                strFile = tf(i)
                 ' One connection is reused, so it must be closed before the next file opens.
                 cn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strFile
                 cn.Open()
@@ -86,7 +85,7 @@ Public Class SelectMDB
         DataGridView1.Columns("大会名").Width = 330
         DataGridView1.Columns("Data").Width = 200
         DataGridView1.Columns("File").Visible = False
-        lblSelectedDirectory.Text = My.Settings.ResultFile.ToString
+        lblSelectedDirectory.Text = My.Settings.ResultFile
         My.Settings.Save()
         ChangeData()
     End Sub
