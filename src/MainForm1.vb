@@ -143,7 +143,6 @@ Public Class MainForm1
 
         hyouji()
     End Sub
-    '【20101.01 完成形】
     Private Sub Program()
         Dim MDBpath As String = My.Settings.ResultDataFileName
 
@@ -332,7 +331,7 @@ Public Class MainForm1
                 ' With zero-lane numbering the stored lane is one less than the database lane, so
                 ' database lanes 1 to 10 become 0 to 9. The row filter and the empty-lane numbers
                 ' below must apply the same shift.
-                r("水路") = If(CheckZero(lstPro) = False, OleDbrd("水路"), OleDbrd("水路") - 1)    '2019.03.20
+                r("水路") = If(CheckZero(lstPro) = False, OleDbrd("水路"), OleDbrd("水路") - 1)
                 r("氏名") = OleDbrd("氏名").ToString.Trim
                 r("カナ") = OleDbrd("カナ")
                 ' With the checkbox on, the affiliation reads as the federation name with
@@ -369,7 +368,7 @@ Public Class MainForm1
                 row.CreateCells(DGV)
                 ' The filter matches the shifted values: with zero-lane numbering, loop values 1
                 ' to 10 look for lanes 0 to 9.
-                dv.RowFilter = If(CheckZero(lstPro) = False, "水路 = " & i, "水路 = " & i - 1)   '2019.03.20
+                dv.RowFilter = If(CheckZero(lstPro) = False, "水路 = " & i, "水路 = " & i - 1)
                 Dim strEntryTime As String = ""
                 ' A lane with no record, or with more than one, keeps only its lane number and
                 ' leaves the other cells Nothing. sensyuOrder, btnN_Click and DGV_CellClick treat
@@ -395,7 +394,7 @@ Public Class MainForm1
                 Else
                     ' The string minus integer is converted to a number, so i = 1 shows 0,
                     ' matching the shifted numbers of filled rows.
-                    row.Cells(0).Value = If(CheckZero(lstPro) = False, i.ToString, i.ToString - 1)   '2019.03.20
+                    row.Cells(0).Value = If(CheckZero(lstPro) = False, i.ToString, i.ToString - 1)
                 End If
                 row.Height = pickheight
                 DGV.Rows.Add(row)
@@ -525,7 +524,7 @@ Public Class MainForm1
                 r("競技番号") = OleDbrd("競技番号")
                 r("組") = OleDbrd("組")
                 r("有効") = OleDbrd("有効")
-                r("水路") = If(CheckZero(lstPro) = False, OleDbrd("水路"), OleDbrd("水路") - 1)  '2019.03.20
+                r("水路") = If(CheckZero(lstPro) = False, OleDbrd("水路"), OleDbrd("水路") - 1)
                 r("チーム名") = If(chkKamei.Checked = False, OleDbrd("チーム名").ToString.Trim, OleDbrd("加盟団体名称").ToString.Replace(" ", "") & "・" & OleDbrd("チーム名").ToString.Trim)
                 ' Full-width spaces inside leg names are removed, while the individual name in
                 ' Kojin is only trimmed.
@@ -565,7 +564,7 @@ Public Class MainForm1
             For i = 1 To LaneEntry
                 Dim row As New System.Windows.Forms.DataGridViewRow
                 row.CreateCells(DGV)
-                dv.RowFilter = If(CheckZero(lstPro) = False, "水路 = " & i, "水路 = " & i - 1)  '2019.03.20
+                dv.RowFilter = If(CheckZero(lstPro) = False, "水路 = " & i, "水路 = " & i - 1)
                 Dim strEntryTime As String = ""
                 If dv.Count = 1 Then
                     For Each drv As DataRowView In dv
@@ -587,7 +586,7 @@ Public Class MainForm1
                         End With
                     Next
                 Else
-                    row.Cells(0).Value = If(CheckZero(lstPro) = False, i.ToString, i.ToString - 1)   '2019.03.20
+                    row.Cells(0).Value = If(CheckZero(lstPro) = False, i.ToString, i.ToString - 1)
                 End If
                 row.Height = pickheight
                 DGV.Rows.Add(row)
