@@ -24,10 +24,10 @@ Public Class MainForm1
     ''' </summary>
     Private index As Integer = 0
     ''' <summary>
-    ''' sensyuOrder sets flag1 when the current lane is empty and flag2 when it is withdrawn.
+    ''' sensyuOrder sets blnEmptyLane for an empty lane and blnWithdrawn for a withdrawn one.
     ''' </summary>
-    Private flag1 As Boolean = False
-    Private flag2 As Boolean = False
+    Private blnEmptyLane As Boolean = False
+    Private blnWithdrawn As Boolean = False
 
     'プログラムリストを構成
     Structure lstProgram
@@ -700,8 +700,8 @@ Public Class MainForm1
         Dim maxcnt As Integer = NoOfLane(CType(lstPro.SelectedItem, ProLst).Stlst)          ' 決勝レースの場合 一巡のケース + 棄権者を考慮してもう一巡する
         Dim K As Integer = 0
 
-        flag1 = False
-        flag2 = False
+        blnEmptyLane = False
+        blnWithdrawn = False
         rownum = 999
 
         If index <= (maxcnt - 1) Then
@@ -720,7 +720,7 @@ Public Class MainForm1
 
                 ' 選手の照会状況は以下のプロパティを参照すればよい　すでにデータがセットされてればよい
                 If IsNothing(DGV.Rows(rownum).Cells(3).Value) Then
-                    flag1 = True
+                    blnEmptyLane = True
 
                     If index < maxcnt - 1 Then
                         index += 1
@@ -728,7 +728,7 @@ Public Class MainForm1
                     End If
 
                 ElseIf DGV.Rows(rownum).Cells("備考").Value.ToString = "棄権" Then
-                    flag2 = True
+                    blnWithdrawn = True
                     If index < maxcnt - 1 Then
                         index += 1
                         sensyuOrder(index)
@@ -738,14 +738,14 @@ Public Class MainForm1
             Catch
             End Try
 
-            ' flag1, flag2 and rownum are fields, and each call resets them. After a
+            ' blnEmptyLane, blnWithdrawn and rownum are fields, and each call resets them. After a
             ' recursive skip they describe the innermost call. If the last row is empty or
             ' withdrawn, it is not selected. The earlier row is cleared first: with MultiSelect off the
             ' grid holds one row on Windows, but Mono's grid keeps both selected.
             If rownum = maxcnt - 1 Then
                 ' 展開盤用のデータが更新されない対策　最後のデータでrownumがカウントアップされず同じ行の表示が繰り返されてしまう
-                If flag1 = False Then
-                    If flag2 = False Then
+                If blnEmptyLane = False Then
+                    If blnWithdrawn = False Then
                         DGV.ClearSelection()
                         DGV.Rows(rownum).Selected = True
                     End If
