@@ -35,13 +35,13 @@ Partial Class MainForm1
         Me.btnNP = New System.Windows.Forms.Button()
         Me.btnStartList = New System.Windows.Forms.Button()
         Me.btnResult = New System.Windows.Forms.Button()
-        Me.button1 = New System.Windows.Forms.Button()
-        Me.button2 = New System.Windows.Forms.Button()
-        Me.numericUpDown1 = New System.Windows.Forms.NumericUpDown()
+        Me.btnEventResult = New System.Windows.Forms.Button()
+        Me.btnShowHide = New System.Windows.Forms.Button()
+        Me.numSpeed = New System.Windows.Forms.NumericUpDown()
         Me.label1 = New System.Windows.Forms.Label()
         CType(Me.DGV, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.groupBox1.SuspendLayout()
-        CType(Me.numericUpDown1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.numSpeed, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'lblCompName1
@@ -235,43 +235,43 @@ Partial Class MainForm1
         Me.btnResult.UseVisualStyleBackColor = False
         AddHandler Me.btnResult.Click, AddressOf Me.btnResult_Click
         '
-        'button1
+        'btnEventResult
         '
-        Me.button1.BackColor = System.Drawing.Color.Aqua
-        Me.button1.Font = New System.Drawing.Font("MS UI Gothic", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.button1.ForeColor = System.Drawing.Color.Black
-        Me.button1.Location = New System.Drawing.Point(257, 473)
-        Me.button1.Name = "button1"
-        Me.button1.Size = New System.Drawing.Size(121, 46)
-        Me.button1.TabIndex = 31
-        Me.button1.Text = "種目別競技結果"
-        Me.button1.UseVisualStyleBackColor = False
-        AddHandler Me.button1.Click, AddressOf Me.button1_Click
+        Me.btnEventResult.BackColor = System.Drawing.Color.Aqua
+        Me.btnEventResult.Font = New System.Drawing.Font("MS UI Gothic", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnEventResult.ForeColor = System.Drawing.Color.Black
+        Me.btnEventResult.Location = New System.Drawing.Point(257, 473)
+        Me.btnEventResult.Name = "btnEventResult"
+        Me.btnEventResult.Size = New System.Drawing.Size(121, 46)
+        Me.btnEventResult.TabIndex = 31
+        Me.btnEventResult.Text = "種目別競技結果"
+        Me.btnEventResult.UseVisualStyleBackColor = False
+        AddHandler Me.btnEventResult.Click, AddressOf Me.btnEventResult_Click
         '
-        'button2
+        'btnShowHide
         '
-        Me.button2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
-        Me.button2.Font = New System.Drawing.Font("MS UI Gothic", 14.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.button2.Location = New System.Drawing.Point(10, 473)
-        Me.button2.Name = "button2"
-        Me.button2.Size = New System.Drawing.Size(241, 46)
-        Me.button2.TabIndex = 32
-        Me.button2.Text = "スタートリスト表示"
-        Me.button2.UseVisualStyleBackColor = False
-        AddHandler Me.button2.Click, AddressOf Me.button2_Click
+        Me.btnShowHide.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.btnShowHide.Font = New System.Drawing.Font("MS UI Gothic", 14.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnShowHide.Location = New System.Drawing.Point(10, 473)
+        Me.btnShowHide.Name = "btnShowHide"
+        Me.btnShowHide.Size = New System.Drawing.Size(241, 46)
+        Me.btnShowHide.TabIndex = 32
+        Me.btnShowHide.Text = "スタートリスト表示"
+        Me.btnShowHide.UseVisualStyleBackColor = False
+        AddHandler Me.btnShowHide.Click, AddressOf Me.btnShowHide_Click
         '
-        'numericUpDown1
+        'numSpeed
         '
-        Me.numericUpDown1.Font = New System.Drawing.Font("MS UI Gothic", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.numericUpDown1.Location = New System.Drawing.Point(438, 485)
-        Me.numericUpDown1.Maximum = New Decimal(New Integer() {4, 0, 0, 0})
-        Me.numericUpDown1.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.numericUpDown1.Name = "numericUpDown1"
-        Me.numericUpDown1.Size = New System.Drawing.Size(60, 26)
-        Me.numericUpDown1.TabIndex = 33
-        Me.numericUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.numericUpDown1.Value = New Decimal(New Integer() {3, 0, 0, 0})
-        AddHandler Me.numericUpDown1.ValueChanged, AddressOf Me.numericUpDown1_ValueChanged
+        Me.numSpeed.Font = New System.Drawing.Font("MS UI Gothic", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.numSpeed.Location = New System.Drawing.Point(438, 485)
+        Me.numSpeed.Maximum = New Decimal(New Integer() {4, 0, 0, 0})
+        Me.numSpeed.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.numSpeed.Name = "numSpeed"
+        Me.numSpeed.Size = New System.Drawing.Size(60, 26)
+        Me.numSpeed.TabIndex = 33
+        Me.numSpeed.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.numSpeed.Value = New Decimal(New Integer() {3, 0, 0, 0})
+        AddHandler Me.numSpeed.ValueChanged, AddressOf Me.numSpeed_ValueChanged
         '
         'label1
         '
@@ -288,9 +288,9 @@ Partial Class MainForm1
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(512, 931)
         Me.Controls.Add(Me.label1)
-        Me.Controls.Add(Me.numericUpDown1)
-        Me.Controls.Add(Me.button2)
-        Me.Controls.Add(Me.button1)
+        Me.Controls.Add(Me.numSpeed)
+        Me.Controls.Add(Me.btnShowHide)
+        Me.Controls.Add(Me.btnEventResult)
         Me.Controls.Add(Me.btnResult)
         Me.Controls.Add(Me.btnStartList)
         Me.Controls.Add(Me.btnNP)
@@ -312,7 +312,7 @@ Partial Class MainForm1
         CType(Me.DGV, System.ComponentModel.ISupportInitialize).EndInit()
         Me.groupBox1.ResumeLayout(False)
         Me.groupBox1.PerformLayout()
-        CType(Me.numericUpDown1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.numSpeed, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -333,8 +333,8 @@ Partial Class MainForm1
     Private btnNP As System.Windows.Forms.Button
     Private btnStartList As System.Windows.Forms.Button
     Private btnResult As System.Windows.Forms.Button
-    Private button1 As System.Windows.Forms.Button
-    Private button2 As System.Windows.Forms.Button
-    Private numericUpDown1 As System.Windows.Forms.NumericUpDown
+    Private btnEventResult As System.Windows.Forms.Button
+    Private btnShowHide As System.Windows.Forms.Button
+    Private numSpeed As System.Windows.Forms.NumericUpDown
     Private label1 As System.Windows.Forms.Label
 End Class

@@ -138,7 +138,7 @@ Public Class MainForm1
 
         ' The spinner's starting value, 3 by default, is stored so the setting matches the control
         ' before it is ever changed.
-        My.Settings.SleepTime = numericUpDown1.Value
+        My.Settings.SleepTime = numSpeed.Value
         My.Settings.Save()
 
         hyouji()
@@ -772,7 +772,7 @@ Public Class MainForm1
         ' 初期のセッティングは、すでに Form load の中かプログラムリストの index が変更されたときに行われることになっている
         ' 後から分かりにくいから comment を多めにいれる
         mf3.ShowPicturebox = True
-        button2.Text = "スタートリスト表示"
+        btnShowHide.Text = "スタートリスト表示"
         mf4.blnShow = False
         mf4.blnResult = False
         mf4.hyouji()
@@ -985,7 +985,7 @@ Public Class MainForm1
         End If
         mf4.blnRelay = current.blnRelay
         mf4.blnShow = False
-        button2.Text = "スタートリスト表示"
+        btnShowHide.Text = "スタートリスト表示"
         If Not mf4 Is Nothing Then mf4.hyouji()
         hyouji()
 
@@ -1006,7 +1006,7 @@ Public Class MainForm1
         mf3.ShowPicturebox = False
         mf4.SendData = lstPro.Text
 
-        button2.Text = "スタートリスト表示"
+        btnShowHide.Text = "スタートリスト表示"
         mf4.blnShow = False
         mf4.hyouji()
         mf4.ChkKamei = chkKamei.Checked
@@ -1120,7 +1120,7 @@ Public Class MainForm1
         End If
         mf4.blnRelay = current.blnRelay
         mf4.blnShow = True
-        button2.Text = "スタートリスト非表示"
+        btnShowHide.Text = "スタートリスト非表示"
         If Not mf4 Is Nothing Then mf4.hyouji()
 
         hyouji()
@@ -1129,7 +1129,7 @@ Public Class MainForm1
 
     Private Sub btnResult_Click(sender As Object, e As EventArgs)
         mf4.blnShow = True
-        button2.Text = "組別非表示"
+        btnShowHide.Text = "組別非表示"
         mf4.blnResult = True
         mf4.hyouji()
         hyouji()
@@ -1137,12 +1137,12 @@ Public Class MainForm1
 
     End Sub
 
-    Private Sub button1_Click(sender As Object, e As EventArgs)
+    Private Sub btnEventResult_Click(sender As Object, e As EventArgs)
 
         mf3.ShowPicturebox = False
         mf4.SendData = ""
         mf4.blnShow = True
-        button2.Text = "種目別非表示"
+        btnShowHide.Text = "種目別非表示"
         mf4.blnResult = True
 
         ' セッティング用　プロパティを直接操作しても、MAINFORM4側の表示条件が合わないと表示されない
@@ -1165,36 +1165,36 @@ Public Class MainForm1
     ''' or in the other handlers; otherwise a press only calls hyouji. The 種目別 cases redraw with
     ''' hyoujiS, the others with hyouji.
     ''' </summary>
-    Private Sub button2_Click(sender As Object, e As EventArgs)
+    Private Sub btnShowHide_Click(sender As Object, e As EventArgs)
         mf3.ShowPicturebox = False
-        Select Case button2.Text
+        Select Case btnShowHide.Text
             Case "スタートリスト表示"
-                button2.Text = "スタートリスト非表示"
+                btnShowHide.Text = "スタートリスト非表示"
                 mf4.blnShow = True
                 mf4.blnResult = False
                 mf4.hyouji()
             Case "スタートリスト非表示"
-                button2.Text = "スタートリスト表示"
+                btnShowHide.Text = "スタートリスト表示"
                 mf4.blnShow = False
                 mf4.blnResult = False
                 mf4.hyouji()
             Case "組別表示"
-                button2.Text = "組別非表示"
+                btnShowHide.Text = "組別非表示"
                 mf4.blnShow = True
                 mf4.blnResult = True
                 mf4.hyouji()
             Case "組別非表示"
-                button2.Text = "組別表示"
+                btnShowHide.Text = "組別表示"
                 mf4.blnShow = False
                 mf4.blnResult = True
                 mf4.hyouji()
             Case "種目別表示"
-                button2.Text = "種目別非表示"
+                btnShowHide.Text = "種目別非表示"
                 mf4.blnShow = True
                 mf4.blnResult = True
                 mf4.hyoujiS()
             Case "種目別非表示"
-                button2.Text = "種目別表示"
+                btnShowHide.Text = "種目別表示"
                 mf4.blnShow = False
                 mf4.blnResult = True
                 mf4.hyoujiS()
@@ -1207,8 +1207,8 @@ Public Class MainForm1
     ''' <summary>
     ''' The spinner allows 1 to 4, so the Int16 conversion cannot overflow.
     ''' </summary>
-    Private Sub numericUpDown1_ValueChanged(sender As Object, e As EventArgs)
-        My.Settings.SleepTime = Convert.ToInt16(numericUpDown1.Value)
+    Private Sub numSpeed_ValueChanged(sender As Object, e As EventArgs)
+        My.Settings.SleepTime = Convert.ToInt16(numSpeed.Value)
         My.Settings.Save()
     End Sub
 

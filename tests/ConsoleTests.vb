@@ -165,8 +165,8 @@ Public Class ConsoleTests
     Public Sub EventResultRanksEveryHeatTogether()
         Meet.Change(IO.Path.Combine(folder, "Swim01.mdb"), "UPDATE 記録マスター SET ゴール = ? WHERE UID = 1 AND 水路 = 8", "1:00.20")
         Start()
-        Meet.Find(Of NumericUpDown)(console, "numericUpDown1").Value = 4
-        Press("button1")
+        Meet.Find(Of NumericUpDown)(console, "numSpeed").Value = 4
+        Press("btnEventResult")
         Assert.That(Column(Board(), 0).Take(4), [Is].EqualTo({"1", "2", "3", "4"}))
         Assert.That(Column(Board(), 3).Take(2), [Is].EqualTo({"佐藤　十郎", "上田　三郎"}))
         Assert.That(Board().Location.Y, [Is].EqualTo(75))
@@ -177,11 +177,11 @@ Public Class ConsoleTests
     Public Sub ShowHideButtonTogglesTheCurrentView()
         Start()
         Press("btnResult")
-        Dim button2 = Meet.Find(Of Button)(console, "button2")
-        Press("button2")
-        Assert.That({button2.Text, Board().Visible.ToString()}, [Is].EqualTo({"組別表示", "False"}))
-        Press("button2")
-        Assert.That({button2.Text, Board().Visible.ToString(), Column(Board(), 0)(0)}, [Is].EqualTo({"組別非表示", "True", "1"}))
+        Dim btnShowHide = Meet.Find(Of Button)(console, "btnShowHide")
+        Press("btnShowHide")
+        Assert.That({btnShowHide.Text, Board().Visible.ToString()}, [Is].EqualTo({"組別表示", "False"}))
+        Press("btnShowHide")
+        Assert.That({btnShowHide.Text, Board().Visible.ToString(), Column(Board(), 0)(0)}, [Is].EqualTo({"組別非表示", "True", "1"}))
     End Sub
 
     <Test>
@@ -197,7 +197,7 @@ Public Class ConsoleTests
     <Test>
     Public Sub SpeedIsSaved()
         Start()
-        Meet.Find(Of NumericUpDown)(console, "numericUpDown1").Value = 2
+        Meet.Find(Of NumericUpDown)(console, "numSpeed").Value = 2
         Assert.That(YouTubeLiveTiming.My.Settings.SleepTime, [Is].EqualTo(2))
     End Sub
 
