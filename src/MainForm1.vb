@@ -956,8 +956,8 @@ Public Class MainForm1
         mf3.Close()
         mf4.Close()
 
-        Dim MainForm0 As New SelectMDB
-        MainForm0.Show()
+        Dim frmSelect As New SelectMDB
+        frmSelect.Show()
 
         Me.Close()
     End Sub

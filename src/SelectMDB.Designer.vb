@@ -21,7 +21,7 @@ Partial Class SelectMDB
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SelectMDB))
         Me.tableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
-        Me.btnClose = New System.Windows.Forms.Button
+        Me.btnSelect = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.lblSelectedDirectory = New System.Windows.Forms.Label
         Me.btnSelectDirectory = New System.Windows.Forms.Button
@@ -36,7 +36,7 @@ Partial Class SelectMDB
         Me.tableLayoutPanel1.ColumnCount = 2
         Me.tableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
         Me.tableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-        Me.tableLayoutPanel1.Controls.Add(Me.btnClose, 0, 0)
+        Me.tableLayoutPanel1.Controls.Add(Me.btnSelect, 0, 0)
         Me.tableLayoutPanel1.Controls.Add(Me.btnCancel, 1, 0)
         Me.tableLayoutPanel1.Location = New System.Drawing.Point(412, 469)
         Me.tableLayoutPanel1.Name = "tableLayoutPanel1"
@@ -46,16 +46,16 @@ Partial Class SelectMDB
         Me.tableLayoutPanel1.Size = New System.Drawing.Size(180, 35)
         Me.tableLayoutPanel1.TabIndex = 22
         '
-        'btnClose
+        'btnSelect
         '
-        Me.btnClose.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.btnClose.Location = New System.Drawing.Point(3, 3)
-        Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(84, 29)
-        Me.btnClose.TabIndex = 3
-        Me.btnClose.Text = "選択"
-        Me.btnClose.UseVisualStyleBackColor = False
-        AddHandler Me.btnClose.Click, AddressOf Me.btnClose_Click
+        Me.btnSelect.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.btnSelect.Location = New System.Drawing.Point(3, 3)
+        Me.btnSelect.Name = "btnSelect"
+        Me.btnSelect.Size = New System.Drawing.Size(84, 29)
+        Me.btnSelect.TabIndex = 3
+        Me.btnSelect.Text = "選択"
+        Me.btnSelect.UseVisualStyleBackColor = False
+        AddHandler Me.btnSelect.Click, AddressOf Me.btnSelect_Click
         '
         'btnCancel
         '
@@ -126,7 +126,7 @@ Partial Class SelectMDB
 
     End Sub
     Private tableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
-    Private btnClose As System.Windows.Forms.Button
+    Private btnSelect As System.Windows.Forms.Button
     Private btnCancel As System.Windows.Forms.Button
     Private lblSelectedDirectory As System.Windows.Forms.Label
     Private btnSelectDirectory As System.Windows.Forms.Button

@@ -22,10 +22,10 @@ Public Class SelectMDB
         End If
         ' Any error stops the scan; rows already added stay and are still sorted.
         Try
-            Dim tf() As String = System.IO.Directory.GetFiles(lblSelectedDirectory.Text, "Swim*.mdb", IO.SearchOption.TopDirectoryOnly)
-            For i = 0 To tf.Length - 1
+            Dim files() As String = System.IO.Directory.GetFiles(lblSelectedDirectory.Text, "Swim*.mdb", IO.SearchOption.TopDirectoryOnly)
+            For i = 0 To files.Length - 1
                 Dim strFile As String
-                strFile = tf(i)
+                strFile = files(i)
                 ' One connection is reused, so it must be closed before the next file opens.
                 cn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strFile
                 cn.Open()
@@ -36,7 +36,7 @@ Public Class SelectMDB
                 If rd.Item("大会名１").ToString.Length > 0 Then
                     ' The two characters before the extension become the number, e.g. "Swim07.mdb"
                     ' gives 7, shown as "07"; a non-digit there throws and ends the scan.
-                    Dim tint As Integer = Convert.ToInt32(strFile.Substring(strFile.LastIndexOf(".") - 2, 2))
+                    Dim meetNumber As Integer = Convert.ToInt32(strFile.Substring(strFile.LastIndexOf(".") - 2, 2))
                     Dim strDate As String = Nothing
                     ' Equal start and end show one long date; otherwise the end shows month and
                     ' day only.
@@ -45,7 +45,7 @@ Public Class SelectMDB
                     Else
                         strDate = Convert.ToDateTime(rd("始期間")).ToString("D") & "～" & Convert.ToDateTime(rd("終期間")).ToString("M")
                     End If
-                    DataGridView1.Rows.Add(New Object() {tint.ToString("00"), rd("大会名1").ToString, strDate, strFile})
+                    DataGridView1.Rows.Add(New Object() {meetNumber.ToString("00"), rd("大会名1").ToString, strDate, strFile})
                     Application.DoEvents()
                 End If
                 rd.Close()
@@ -60,7 +60,7 @@ Public Class SelectMDB
     End Sub
 
 
-    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' The hidden File column holds the full path added by ChangeData.
             My.Settings.ResultDataFileName = DataGridView1.CurrentRow.Cells("File").Value.ToString

@@ -5,7 +5,7 @@ Public Class ConsoleTests
 
     Private Sub Start()
         Dim f = Meet.StartScreen(folder)
-        Meet.Find(Of Button)(f, "btnClose").PerformClick()
+        Meet.Find(Of Button)(f, "btnSelect").PerformClick()
         Application.DoEvents()
         console = Meet.Open(Of MainForm1)()
     End Sub

@@ -19,10 +19,10 @@ Public Class StartScreenTests
     <Test>
     Public Sub ChoosingAMeetOpensTheConsole()
         Dim none = Meet.StartScreen(IO.Directory.CreateDirectory(IO.Path.Combine(folder, "empty")).FullName)
-        Meet.Find(Of Button)(none, "btnClose").PerformClick()
+        Meet.Find(Of Button)(none, "btnSelect").PerformClick()
         Assert.That(none.Visible, [Is].True)
         Dim f = Meet.StartScreen(folder)
-        Meet.Find(Of Button)(f, "btnClose").PerformClick()
+        Meet.Find(Of Button)(f, "btnSelect").PerformClick()
         Assert.That(YouTubeLiveTiming.My.Settings.ResultDataFileName, [Is].EqualTo(IO.Path.Combine(folder, "Swim01.mdb")))
         Assert.That(f.Visible, [Is].False)
         Assert.That(Meet.Open(Of MainForm1)().Visible, [Is].True)
