@@ -481,29 +481,29 @@ Public Class MainForm4
             ' Order is 有効 descending, then the time in seconds (ゴール秒), then the withdrawal mark,
             ' so "59.80" comes before "1:02.10".
             dv.Sort = "有効 desc,ゴール秒,棄権印刷マーク"
-            ' Tie-aware ranking over rows already sorted by time. rec is the rank shown and rec2
-            ' counts rows that share the current time. Times 30.00, 30.00, 31.00 give ranks 1, 1,
-            ' 3, because the third row adds the two tied rows to rec.
-            Dim rec As Integer = 1
-            Dim rec2 As Integer = 0
-            Dim rec1 As String = ""
+            ' Tie-aware ranking over rows already sorted by time. tieCount counts the rows that
+            ' share the time in lastGoal. Times 30.00, 30.00, 31.00 give ranks 1, 1,
+            ' 3, because the third row adds the two tied rows to rank.
+            Dim rank As Integer = 1
+            Dim tieCount As Integer = 0
+            Dim lastGoal As String = ""
             For Each row As DataRowView In dv
-                ' An empty rec1 means no time has been seen yet, so the first row's time starts
+                ' An empty lastGoal means no time has been seen yet, so the first row's time starts
                 ' the count.
-                If rec1 = "" Then rec1 = row("ゴール").ToString()
-                If rec1 <> row("ゴール").ToString() Then
-                    rec1 = row("ゴール").ToString()
-                    rec = rec + rec2
-                    rec2 = 1
+                If lastGoal = "" Then lastGoal = row("ゴール").ToString()
+                If lastGoal <> row("ゴール").ToString() Then
+                    lastGoal = row("ゴール").ToString()
+                    rank = rank + tieCount
+                    tieCount = 1
                 Else
-                    rec2 = rec2 + 1
+                    tieCount = tieCount + 1
                 End If
                 Dim R1 As DataGridViewRow = New DataGridViewRow()
                 R1.CreateCells(dataGridView)
                 With R1
                     ' Only ○ rows get a rank; × rows are listed without one.
                     If row("有効") = "○" Then
-                        .Cells(0).Value = rec.ToString()
+                        .Cells(0).Value = rank.ToString()
                     End If
                     .Cells(1).Value = row("水路").ToString().Trim()
                     .Cells(2).Value = row("氏名").ToString().Trim()
@@ -710,23 +710,23 @@ Public Class MainForm4
             Next
         Else
             dv.Sort = "有効 desc ,ゴール秒,棄権印刷マーク"
-            Dim rec As Integer = 1
-            Dim rec1 As String = ""
-            Dim rec2 As Integer = 0
+            Dim rank As Integer = 1
+            Dim lastGoal As String = ""
+            Dim tieCount As Integer = 0
             For Each row As DataRowView In dv
-                If rec1 = "" Then rec1 = row("ゴール").ToString()
-                If rec1 <> row("ゴール").ToString() Then
-                    rec1 = row("ゴール").ToString()
-                    rec = rec + rec2
-                    rec2 = 1
+                If lastGoal = "" Then lastGoal = row("ゴール").ToString()
+                If lastGoal <> row("ゴール").ToString() Then
+                    lastGoal = row("ゴール").ToString()
+                    rank = rank + tieCount
+                    tieCount = 1
                 Else
-                    rec2 = rec2 + 1
+                    tieCount = tieCount + 1
                 End If
                 Dim R1 As DataGridViewRow = New DataGridViewRow()
                 R1.CreateCells(dataGridView)
                 With R1
                     If row("有効") = "○" Then
-                        .Cells(0).Value = rec.ToString()
+                        .Cells(0).Value = rank.ToString()
                     End If
 
                     .Cells(1).Value = row("水路").ToString().Trim()
@@ -923,23 +923,23 @@ Public Class MainForm4
         Else
             ' Ranks here run across all heats of the event, not heat by heat.
             dv.Sort = "有効 desc,ゴール秒,棄権印刷マーク"
-            Dim rec As Integer = 1
-            Dim rec1 As String = ""
-            Dim rec2 As Integer = 0
+            Dim rank As Integer = 1
+            Dim lastGoal As String = ""
+            Dim tieCount As Integer = 0
             For Each row As DataRowView In dv
-                If rec1 = "" Then rec1 = row("ゴール").ToString()
-                If rec1 <> row("ゴール").ToString() Then
-                    rec1 = row("ゴール").ToString()
-                    rec = rec + rec2
-                    rec2 = 1
+                If lastGoal = "" Then lastGoal = row("ゴール").ToString()
+                If lastGoal <> row("ゴール").ToString() Then
+                    lastGoal = row("ゴール").ToString()
+                    rank = rank + tieCount
+                    tieCount = 1
                 Else
-                    rec2 = rec2 + 1
+                    tieCount = tieCount + 1
                 End If
                 Dim R1 As DataGridViewRow = New DataGridViewRow()
                 R1.CreateCells(dataGridView)
                 With R1
                     If row("有効") = "○" Then
-                        .Cells(0).Value = rec.ToString()
+                        .Cells(0).Value = rank.ToString()
                     End If
                     .Cells(1).Value = row("組").ToString().Trim()
                     .Cells(2).Value = row("水路").ToString().Trim()
@@ -1143,23 +1143,23 @@ Public Class MainForm4
             Next
         Else
             dv.Sort = "有効 desc ,ゴール秒,棄権印刷マーク"
-            Dim rec As Integer = 1
-            Dim rec1 As String = ""
-            Dim rec2 As Integer = 0
+            Dim rank As Integer = 1
+            Dim lastGoal As String = ""
+            Dim tieCount As Integer = 0
             For Each row As DataRowView In dv
-                If rec1 = "" Then rec1 = row("ゴール").ToString()
-                If rec1 <> row("ゴール").ToString() Then
-                    rec1 = row("ゴール").ToString()
-                    rec = rec + rec2
-                    rec2 = 1
+                If lastGoal = "" Then lastGoal = row("ゴール").ToString()
+                If lastGoal <> row("ゴール").ToString() Then
+                    lastGoal = row("ゴール").ToString()
+                    rank = rank + tieCount
+                    tieCount = 1
                 Else
-                    rec2 = rec2 + 1
+                    tieCount = tieCount + 1
                 End If
                 Dim R1 As DataGridViewRow = New DataGridViewRow()
                 R1.CreateCells(dataGridView)
                 With R1
                     If row("有効") = "○" Then
-                        .Cells(0).Value = rec.ToString()
+                        .Cells(0).Value = rank.ToString()
                     End If
                     .Cells(1).Value = row("組").ToString().Trim()
                     .Cells(2).Value = row("水路").ToString().Trim()
